@@ -228,6 +228,9 @@ Namespace facturadorelectronico.app
         End Function
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
+    Public Delegate Sub cancelarComprobanteCompletedEventHandler(ByVal sender As Object, ByVal e As cancelarComprobanteCompletedEventArgs)
+    
     ''' <summary>
     ''' Carries the outcome of a background cancelarComprobante call. Read Error or Cancelled before
     ''' Result to avoid the exception Result raises.
@@ -258,6 +261,9 @@ Namespace facturadorelectronico.app
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
+    Public Delegate Sub CancelarComprobanteRetencionesCompletedEventHandler(ByVal sender As Object, ByVal e As CancelarComprobanteRetencionesCompletedEventArgs)
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -279,6 +285,9 @@ Namespace facturadorelectronico.app
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
+    Public Delegate Sub EnviarCancelacionPFXCompletedEventHandler(ByVal sender As Object, ByVal e As EnviarCancelacionPFXCompletedEventArgs)
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -299,6 +308,9 @@ Namespace facturadorelectronico.app
             End Get
         End Property
     End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
+    Public Delegate Sub obtenerTimbradoCompletedEventHandler(ByVal sender As Object, ByVal e As obtenerTimbradoCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
