@@ -71,7 +71,7 @@ Public Class TimbradoTests
         Assert.Equal("205", Estatus(acuse, retencionesUuid))
         Assert.Equal("205", Estatus(acuse, otherIssuer))
         Assert.Equal("205", Estatus(client.CancelarComprobanteRetenciones(Cancelacion(Rfc, cfdiUuid), User, Password), cfdiUuid))
-        Assert.Equal("205", Estatus(New timbradopruebas.wsTimbrado().cancelarComprobante(Cancelacion(Rfc, cfdiUuid), User, Password), cfdiUuid))
+        Assert.Equal("205", Estatus(New timbradopruebas.wsTimbrado().CancelarComprobanteRetenciones(Cancelacion(Rfc, retencionesUuid), User, Password), retencionesUuid))
     End Sub
 
     <Fact>
