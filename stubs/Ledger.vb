@@ -62,7 +62,7 @@ Public Class Ledger
                 Throw New Refusal("307", "El documento contiene un timbre previo")
             End If
             Dim record As New Record With {.Uuid = Guid.NewGuid().ToString().ToUpperInvariant(), .Rfc = rfc, .Sello = sello,
-                .Fecha = DateTime.Now.ToString("yyyy-MM-dd'T'HH:mm:ss", CultureInfo.InvariantCulture), .Status = status, .Retenciones = retenciones}
+                .Fecha = Timestamp(), .Status = status, .Retenciones = retenciones}
             record.SelloSAT = Seal($"||1.1|{record.Uuid}|{record.Fecha}|{RfcProvCertif}|{sello}|{NoCertificadoSAT}||")
             Dim complemento = root("Complemento", root.NamespaceURI)
             If complemento Is Nothing Then complemento = CType(root.AppendChild(doc.CreateElement(root.Prefix, "Complemento", root.NamespaceURI)), XmlElement)
@@ -120,7 +120,7 @@ Public Class Ledger
     Private Function Acuse(rfc As String, uuids As String(), retenciones As Boolean) As XmlElement
         Dim doc As New XmlDocument()
         Dim result = doc.CreateElement("Acuse")
-        result.SetAttribute("Fecha", DateTime.Now.ToString("yyyy-MM-dd'T'HH:mm:ss", CultureInfo.InvariantCulture))
+        result.SetAttribute("Fecha", Timestamp())
         result.SetAttribute("RfcEmisor", rfc)
         SyncLock records
             For Each uuid In uuids
@@ -132,6 +132,10 @@ Public Class Ledger
             Next
         End SyncLock
         Return result
+    End Function
+
+    Private Shared Function Timestamp() As String
+        Return DateTime.Now.ToString("yyyy-MM-dd'T'HH:mm:ss", CultureInfo.InvariantCulture)
     End Function
 
     Private Shared Function Load(text As String) As XmlDocument

@@ -58,8 +58,9 @@ Public Class StubServer
 
     Private Sub Answer(context As HttpListenerContext)
         Dim response = context.Response
+        Dim path = context.Request.Url.AbsolutePath.TrimEnd("/"c)
         Dim ledger As Ledger = Nothing
-        If Not ledgers.TryGetValue(context.Request.Url.AbsolutePath.TrimEnd("/"c), ledger) Then
+        If Not ledgers.TryGetValue(path, ledger) Then
             response.StatusCode = 404
             response.Close()
             Return
@@ -71,9 +72,9 @@ Public Class StubServer
             Dim op = CType(request.GetElementsByTagName("Body", SoapNs)(0).SelectSingleNode("*"), XmlElement)
             If Field(op, "usuario", "Usuario", "usuariotimbrado", "username") <> user OrElse Field(op, "password", "passwordtimbrado") <> password Then
                 reply = Fault("soap:Client", "Usuario o contraseña inválidos")
-            ElseIf op.NamespaceURI = TimbradoNs AndAlso context.Request.Url.AbsolutePath.StartsWith("/facturadorelectronico/") Then
+            ElseIf op.NamespaceURI = TimbradoNs AndAlso path.StartsWith("/facturadorelectronico/") Then
                 reply = Timbrado(ledger, op)
-            ElseIf op.NamespaceURI = StampNs AndAlso context.Request.Url.AbsolutePath.StartsWith("/finkok/") Then
+            ElseIf op.NamespaceURI = StampNs AndAlso path.StartsWith("/finkok/") Then
                 reply = Stamp(ledger, op)
             Else
                 reply = Fault("soap:Client", "Operación desconocida: " & op.Name)
