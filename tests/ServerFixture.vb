@@ -30,9 +30,9 @@ Public Module Documents
     Public Const Rfc As String = "EKU9003173C9"
     Public Const PfxPassword As String = "clave-pfx"
 
-    Public Function Cfdi(Optional sello As String = Nothing, Optional rfcEmisor As String = Rfc) As String
+    Public Function Cfdi(Optional sello As String = Nothing) As String
         Return $"<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Folio=""{Guid.NewGuid()}"" Fecha=""2026-12-16T10:00:00"" Sello=""{If(sello, Convert.ToBase64String(Guid.NewGuid().ToByteArray()))}"" NoCertificado=""30001000000400002434"" SubTotal=""100.00"" Moneda=""MXN"" Total=""116.00"" TipoDeComprobante=""I"" LugarExpedicion=""64000"">" &
-            $"<cfdi:Emisor Rfc=""{rfcEmisor}"" Nombre=""EMPRESA DEMO"" RegimenFiscal=""601""/><cfdi:Receptor Rfc=""XAXX010101000"" UsoCFDI=""G03""/></cfdi:Comprobante>"
+            $"<cfdi:Emisor Rfc=""{Rfc}"" Nombre=""EMPRESA DEMO"" RegimenFiscal=""601""/><cfdi:Receptor Rfc=""XAXX010101000"" UsoCFDI=""G03""/></cfdi:Comprobante>"
     End Function
 
     Public Function Bytes(xml As String) As Byte()

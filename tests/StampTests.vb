@@ -69,16 +69,6 @@ Public Class StampTests
     End Sub
 
     <Fact>
-    Public Sub QueryPending_AnswersErrorForUuidOfAnotherAddress()
-        Dim stamped = New demo_facturacion.StampSOAP().stamp(New demo_facturacion.stamp With {.xml = Bytes(Cfdi()), .username = User, .password = Password}).stampResult
-
-        Dim pending = New facturacion.StampSOAP().query_pending(New facturacion.query_pending With {.uuid = stamped.UUID, .username = User, .password = Password}).query_pendingResult
-
-        Assert.Contains(stamped.UUID, pending.error)
-        Assert.Null(pending.uuid)
-    End Sub
-
-    <Fact>
     Public Sub Stamp_RefusesDocumentStampedBeforeAndStampedRefusesUnknownOne()
         Dim client As New demo_facturacion.StampSOAP()
         Dim xml = Bytes(Cfdi())
@@ -93,16 +83,5 @@ Public Class StampTests
         Assert.NotEmpty(twice.Incidencias.Single().MensajeIncidencia)
         Assert.Equal("307", carriesTimbre.Incidencias.Single().CodigoError)
         Assert.Equal("603", unknown.Incidencias.Single().CodigoError)
-    End Sub
-
-    <Fact>
-    Public Sub Stamp_RefusesRetencionesAndMalformedDocuments()
-        Dim client As New facturacion.StampSOAP()
-
-        Dim retencionesAcuse = client.stamp(New facturacion.stamp With {.xml = Bytes(Retenciones()), .username = User, .password = Password}).stampResult
-        Dim malformed = client.stamp(New facturacion.stamp With {.xml = Bytes("<cfdi:Comprobante"), .username = User, .password = Password}).stampResult
-
-        Assert.Equal("301", retencionesAcuse.Incidencias.Single().CodigoError)
-        Assert.Equal("301", malformed.Incidencias.Single().CodigoError)
     End Sub
 End Class

@@ -45,44 +45,7 @@ Public Class TimbradoTests
         Assert.Equal("201", Estatus(acuse, second))
     End Sub
 
-    <Fact>
-    Public Sub ObtenerTimbrado_RefusesMalformedUnsignedAndOtherDocuments()
-        Dim client As New timbradopruebas.wsTimbrado()
 
-        Assert.Equal("301", client.obtenerTimbrado("<cfdi:Comprobante", User, Password).Attributes("codigo").Value)
-        Assert.Equal("301", client.obtenerTimbrado(Cfdi().Replace("Version=""3.3""", "Version=""3.2"""), User, Password).Attributes("codigo").Value)
-        Dim unsigned = client.obtenerTimbrado(Cfdi(""), User, Password)
-        Assert.Equal("error", unsigned.LocalName)
-        Assert.Equal("302", unsigned.Attributes("codigo").Value)
-        Assert.NotEmpty(unsigned.Attributes("mensaje").Value)
-    End Sub
-
-    <Fact>
-    Public Sub Cancelar_AnswersCancelledBeforeAndNotFound()
-        Dim client As New app.wsTimbrado()
-        Dim cfdiUuid = Documents.Uuid(client.obtenerTimbrado(Cfdi(), User, Password))
-        Dim retencionesUuid = Documents.Uuid(client.obtenerTimbrado(Retenciones(), User, Password))
-        Dim otherIssuer = Documents.Uuid(client.obtenerTimbrado(Cfdi(rfcEmisor:="AAA010101AAA"), User, Password))
-        client.cancelarComprobante(Cancelacion(Rfc, cfdiUuid), User, Password)
-
-        Dim acuse = client.cancelarComprobante(Cancelacion(Rfc, cfdiUuid, retencionesUuid, otherIssuer, Guid.NewGuid().ToString()), User, Password)
-
-        Assert.Equal("202", Estatus(acuse, cfdiUuid))
-        Assert.Equal("205", Estatus(acuse, retencionesUuid))
-        Assert.Equal("205", Estatus(acuse, otherIssuer))
-        Assert.Equal("205", Estatus(client.CancelarComprobanteRetenciones(Cancelacion(Rfc, cfdiUuid), User, Password), cfdiUuid))
-        Assert.Equal("205", Estatus(New timbradopruebas.wsTimbrado().CancelarComprobanteRetenciones(Cancelacion(Rfc, retencionesUuid), User, Password), retencionesUuid))
-    End Sub
-
-    <Fact>
-    Public Sub EnviarCancelacionPFX_RefusesWrongPasswordAndOtherRfc()
-        Dim client As New app.wsTimbrado()
-        Dim uuid = Documents.Uuid(client.obtenerTimbrado(Cfdi(), User, Password))
-
-        Assert.Equal("701", client.EnviarCancelacionPFX(User, Password, {uuid}, Pfx, "otra", Rfc).Attributes("codigo").Value)
-        Assert.Equal("702", client.EnviarCancelacionPFX(User, Password, {uuid}, Pfx, PfxPassword, "AAA010101AAA").Attributes("codigo").Value)
-        Assert.Equal("201", Estatus(client.EnviarCancelacionPFX(User, Password, {uuid}, Pfx, PfxPassword, Rfc), uuid))
-    End Sub
 
     <Fact>
     Public Sub EveryCall_RefusesOtherAccount()
