@@ -892,7 +892,7 @@ Namespace finkok.demo_facturacion
     End Class
     
     ''' <summary>
-    ''' Same shape as stampResponse. Only the element name quick_stampResult differs.
+    ''' Same shape as stampResponse. Only the element name stampedResult differs.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "2.0.50727.5485"),  _
      System.SerializableAttribute(),  _
